@@ -19,6 +19,7 @@ Public NotInheritable Class Scenario
     Public ReadOnly Exe As String = Path.Combine(Folder, "app.sh")
     Public ReadOnly MsiexecLog As String = Path.Combine(Folder, "msiexec.log")
     Private ReadOnly EventLogFolder As String = Path.Combine(Folder, "eventlog")
+    Private ReadOnly StartedMark As String = Path.Combine(Folder, "started")
 
     Public Sub New()
         Directory.CreateDirectory(Packages)
@@ -26,7 +27,7 @@ Public NotInheritable Class Scenario
         File.WriteAllText(Path.Combine(Packages, ProductName & ".msi"), "msi")
         File.WriteAllText(Path.Combine(Packages, ProductName & ".msp"), "msp")
         WriteProduct("1.0.7", Source & "\")
-        File.WriteAllText(Exe, "#!/bin/sh" & vbLf & "touch '" & Path.Combine(Folder, "started") & "'" & vbLf)
+        File.WriteAllText(Exe, "#!/bin/sh" & vbLf & "touch '" & StartedMark & "'" & vbLf)
         Process.Start("chmod", "+x " & Exe).WaitForExit()
     End Sub
 
@@ -62,10 +63,10 @@ Public NotInheritable Class Scenario
     Public Function Started() As Boolean
         ' The script runs on its own after SoltaTro has closed.
         Dim Limit As Date = Now.AddSeconds(5)
-        Do Until File.Exists(Path.Combine(Folder, "started")) OrElse Now > Limit
+        Do Until File.Exists(StartedMark) OrElse Now > Limit
             Threading.Thread.Sleep(100)
         Loop
-        Return File.Exists(Path.Combine(Folder, "started"))
+        Return File.Exists(StartedMark)
     End Function
 
     ''' <summary>
