@@ -128,7 +128,8 @@ Public Module WI
             ' quoted for spaces. WaitForExit blocks until msiexec ends.
             Dim p As Process = Process.Start("msiexec.exe", "/qb /promptrestart /i """ & Source & """")
             p.WaitForExit()
-            Return True
+            ' msiexec's success codes: 0, and 1641 or 3010 when a restart completes the install.
+            Return p.ExitCode = 0 OrElse p.ExitCode = 1641 OrElse p.ExitCode = 3010
         Catch ex As Exception
             ' Errors are shown to the user and reported as False.
             MessageBox.Show(ex.Message, My.Application.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -148,7 +149,7 @@ Public Module WI
             System.IO.File.Copy(PatchPath, Source, True)
             Dim p As Process = Process.Start("msiexec.exe", "/qb /promptrestart /p """ & Source & """")
             p.WaitForExit()
-            Return True
+            Return p.ExitCode = 0 OrElse p.ExitCode = 1641 OrElse p.ExitCode = 3010
         Catch ex As Exception
             MessageBox.Show(ex.Message, My.Application.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False

@@ -74,7 +74,10 @@ Public Class Queries
         Try
             Dim Msi As String = Product.Packages & "\PRIRORIOService.msi"
             Assert.True(InstallaAggiornamento(Scenario.ProductName, Scenario.UpgradeCode, Msi))
-            Assert.Equal({"/qb /promptrestart /i " & Msi}, Product.MsiexecCalls())
+            ' msiexec fails on a package it can't open, and so does the install.
+            File.Delete(Msi)
+            Assert.False(InstallaAggiornamento(Scenario.ProductName, Scenario.UpgradeCode, Msi))
+            Assert.Equal({"/qb /promptrestart /i " & Msi, "/qb /promptrestart /i " & Msi}, Product.MsiexecCalls())
         Finally
             Environment.SetEnvironmentVariable("MSIEXEC_LOG", Nothing)
         End Try
