@@ -92,14 +92,20 @@ Public Class SoltaTro
     Private Function EseguiOperazioniNecessariePrimaDiAggiornare(VersioneCorrente As String) As Boolean
 
 
-        ' Versions are compared as strings, so this only orders correctly when every version has
-        ' the same zero-padded width as this literal; unpadded, "1.0.10" sorts before "1.0.9".
-        If VersioneCorrente < "0001.0000.0000.0003" Then
+        If VersioneConfrontabile(VersioneCorrente) < VersioneConfrontabile("0001.0000.0000.0003") Then
             'NON ci sono operazioni di update da eseguire
         End If
 
         Return True
 
+    End Function
+
+    ''' <summary>
+    ''' Pads every part of the version to five digits, the width of the largest part (65535), so
+    ''' that versions compared as strings follow the numbers: "1.0.10" sorts after "1.0.9".
+    ''' </summary>
+    Private Function VersioneConfrontabile(Versione As String) As String
+        Return String.Join(".", Split(Versione, ".").Select(Function(Parte) Parte.PadLeft(5, "0"c)))
     End Function
 
     Private Sub BackgroundWorker_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker.DoWork
@@ -133,7 +139,7 @@ Public Class SoltaTro
                 System.Threading.Thread.Sleep(7000)
 
                 ' The MSI file 1.0.8 is newer than the MSI 1.0.7 currently installed, install it
-                If strVersMSI > strVersCorrente Then
+                If VersioneConfrontabile(strVersMSI) > VersioneConfrontabile(strVersCorrente) Then
 
                     'MSI
                     If EseguiOperazioniNecessariePrimaDiAggiornare(strVersCorrente) AndAlso WI.InstallaAggiornamento(mcstAppInstalledProductName, mcstAppUpdateCode, strPathMSI) Then
@@ -141,7 +147,7 @@ Public Class SoltaTro
                         SetInconStep(True)
 
                         ' msi ha successo --> msp ?
-                        If strVersMSP > strVersMSI Then
+                        If VersioneConfrontabile(strVersMSP) > VersioneConfrontabile(strVersMSI) Then
                             ' The MSP file 1.0.11 is newer than the MSI 1.0.8 currently installed, install it
                             If WI.InstallaPatch(mcstAppInstalledProductName, mcstAppUpdateCode, strPathMSP) Then
                                 SetInconStep(True)
@@ -161,7 +167,7 @@ Public Class SoltaTro
                         SetInconStep(False)
                     End If
 
-                ElseIf strVersMSP > strVersCorrente Then
+                ElseIf VersioneConfrontabile(strVersMSP) > VersioneConfrontabile(strVersCorrente) Then
                     ' The MSP file 1.0.11 is newer than the MSI 1.0.7 currently installed, install it
                     SetInconStep(False)
                     If WI.InstallaPatch(mcstAppInstalledProductName, mcstAppUpdateCode, strPathMSP) Then

@@ -32,6 +32,11 @@ Public Class Runs
             Assert.Contains("Information: Exe presente", Log)
             Assert.Equal("Information: Procedura di aggiornamento terminata", Log.Last())
         End Using
+        ' Unpadded versions are ordered by the numbers in their parts, not as text.
+        Using Run As New Scenario()
+            Run.Run({Run.Packages, "1.9.0", "1.10.9", "1.10.10", Run.Exe})
+            Assert.Equal({Installed(Run, "/i"), Installed(Run, "/p")}, Run.MsiexecCalls())
+        End Using
     End Sub
 
     <Fact>
