@@ -37,6 +37,12 @@ Public Class SoltaTro
     ''' below must call this the same number of times, or the four icons fall out of step.
     ''' </summary>
     Private Sub SetInconStep(Success As Boolean)
+        ' The worker calls this from its own thread; the icons are changed on the form's thread.
+        If Me.InvokeRequired Then
+            Me.Invoke(New Action(Of Boolean)(AddressOf SetInconStep), Success)
+            Return
+        End If
+
         If Success Then
             Select Case mintStep
                 Case 1
