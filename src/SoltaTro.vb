@@ -223,7 +223,7 @@ Public Class SoltaTro
                         Thread.Sleep(15000)
                     Next
 
-                    SetInconStep(True)
+                    SetInconStep(pr IsNot Nothing)
 
                 Else
                     SetInconStep(False)
@@ -233,7 +233,7 @@ Public Class SoltaTro
             End If
 
         Catch ex As Exception
-            mEventLog.WriteEntry("Errore di aggiornamento: " & ex.Message, EventLogEntryType.Information)
+            mEventLog.WriteEntry("Errore di aggiornamento: " & ex.Message, EventLogEntryType.Error)
         End Try
 
         mEventLog.WriteEntry("Procedura di aggiornamento terminata", EventLogEntryType.Information)
