@@ -115,7 +115,7 @@ Public Module WI
             ' the same name, and installed from that folder.
             If Source.Length > 0 Then
                 Source &= "\" & System.IO.Path.GetFileName(PackagePath)
-                If Source <> PackagePath Then
+                If StrComp(Source, PackagePath, CompareMethod.Text) <> 0 Then
                     System.IO.File.Copy(PackagePath, Source, True)
                 Else
                     Source = PackagePath
@@ -142,11 +142,18 @@ Public Module WI
                                   ByVal UpdateCode As String, _
                                   ByVal PatchPath As String) As Boolean
         Try
-            ' The patch is always copied into the install source folder, overwriting a same-named
-            ' file, then applied with /p.
-            Dim Source As String = GetMWIInstalledProductInstallSource(InstalledProductName, UpdateCode) & "\" & System.IO.Path.GetFileName(PatchPath)
+            ' As for the MSI, with a known install source the patch is copied there, overwriting a
+            ' same-named file, then applied with /p.
+            Dim Source As String = GetMWIInstalledProductInstallSource(InstalledProductName, UpdateCode)
+            If Source.Length > 0 Then
+                Source &= "\" & System.IO.Path.GetFileName(PatchPath)
+                If StrComp(Source, PatchPath, CompareMethod.Text) <> 0 Then
+                    System.IO.File.Copy(PatchPath, Source, True)
+                End If
+            Else
+                Source = PatchPath
+            End If
 
-            System.IO.File.Copy(PatchPath, Source, True)
             Dim p As Process = Process.Start("msiexec.exe", "/qb /promptrestart /p """ & Source & """")
             p.WaitForExit()
             Return p.ExitCode = 0 OrElse p.ExitCode = 1641 OrElse p.ExitCode = 3010

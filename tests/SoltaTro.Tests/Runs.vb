@@ -57,6 +57,12 @@ Public Class Runs
             Assert.False(File.Exists(Path.Combine(Run.Source, "PRIRORIOService.msi")))
             Assert.True(Run.Started())
         End Using
+        ' A patch already in the install source is applied from there.
+        Using Run As New Scenario()
+            Run.WriteProduct("1.0.8", Run.Packages & "\")
+            Run.Run({Run.Packages, V8, V8, V11, Run.Exe})
+            Assert.Equal({"/qb /promptrestart /p " & Run.Packages & "\PRIRORIOService.msp"}, Run.MsiexecCalls())
+        End Using
     End Sub
 
     <Fact>
