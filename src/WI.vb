@@ -106,6 +106,11 @@ Public Module WI
         End If
     End Function
 
+    ' msiexec's success codes: 0, and 1641 or 3010 when a restart completes the install.
+    Private Function MsiexecRiuscito(ByVal ExitCode As Integer) As Boolean
+        Return ExitCode = 0 OrElse ExitCode = 1641 OrElse ExitCode = 3010
+    End Function
+
     Public Function InstallaAggiornamento(ByVal InstalledProductName As String, _
                                           ByVal UpdateCode As String, _
                                           ByVal PackagePath As String) As Boolean
@@ -128,8 +133,7 @@ Public Module WI
             ' quoted for spaces. WaitForExit blocks until msiexec ends.
             Dim p As Process = Process.Start("msiexec.exe", "/qb /promptrestart /i """ & Source & """")
             p.WaitForExit()
-            ' msiexec's success codes: 0, and 1641 or 3010 when a restart completes the install.
-            Return p.ExitCode = 0 OrElse p.ExitCode = 1641 OrElse p.ExitCode = 3010
+            Return MsiexecRiuscito(p.ExitCode)
         Catch ex As Exception
             ' Errors are shown to the user and reported as False.
             MessageBox.Show(ex.Message, My.Application.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -156,7 +160,7 @@ Public Module WI
 
             Dim p As Process = Process.Start("msiexec.exe", "/qb /promptrestart /p """ & Source & """")
             p.WaitForExit()
-            Return p.ExitCode = 0 OrElse p.ExitCode = 1641 OrElse p.ExitCode = 3010
+            Return MsiexecRiuscito(p.ExitCode)
         Catch ex As Exception
             MessageBox.Show(ex.Message, My.Application.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
