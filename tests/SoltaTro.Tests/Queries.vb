@@ -3,7 +3,7 @@ Imports Xunit
 Imports SoltaTro.WI
 
 ''' <summary>
-''' Job 9: the WI queries, in this process, against a product file of the test's own.
+''' The WI queries, in this process, against a product file of the test's own.
 ''' </summary>
 Public Class Queries
     Implements IDisposable
@@ -17,7 +17,7 @@ Public Class Queries
     End Sub
 
     <Fact>
-    Public Sub Job9_InstalledProductAndFileVersionsAreAnswered()
+    Public Sub InstalledProductAndFileVersionsAreAnswered()
         Product.WriteProduct("2.5.31", Product.Source & "\")
         Assert.Equal("0002.0005.0000.0031", GetMWIInstalledProductVersion(Scenario.ProductName, Scenario.UpgradeCode))
         Assert.Equal("2.5.31", GetMWIInstalledProductVersion(Scenario.ProductName, Scenario.UpgradeCode, False))

@@ -2,7 +2,7 @@ Imports System.IO
 Imports Xunit
 
 ''' <summary>
-''' Jobs 2 to 8 and 10: the built SoltaTro.exe run as a user runs it. Each run takes at least 22 s,
+''' The built SoltaTro.exe run as a user runs it. Each run takes at least 22 s,
 ''' the program's own waits.
 ''' </summary>
 Public Class Runs
@@ -15,7 +15,7 @@ Public Class Runs
     End Function
 
     <Fact>
-    Public Sub Job2_NewerMsiAndMspAreBothInstalled()
+    Public Sub NewerMsiAndMspAreBothInstalled()
         Using Run As New Scenario()
             Run.Run({Run.Packages, V7, V8, V11, Run.Exe},
                     Sub()
@@ -40,7 +40,7 @@ Public Class Runs
     End Sub
 
     <Fact>
-    Public Sub Job3_MspNotNewerThanMsiInstallsMsiOnly()
+    Public Sub MspNotNewerThanMsiInstallsMsiOnly()
         Using Run As New Scenario()
             Run.Run({Run.Packages, V7, V8, V8, Run.Exe})
             Assert.Equal({Installed(Run, "/i")}, Run.MsiexecCalls())
@@ -50,7 +50,7 @@ Public Class Runs
     End Sub
 
     <Fact>
-    Public Sub Job4_MsiNotNewerAppliesPatchOnly()
+    Public Sub MsiNotNewerAppliesPatchOnly()
         Using Run As New Scenario()
             Run.Run({Run.Packages, V8, V8, V11, Run.Exe})
             Assert.Equal({Installed(Run, "/p")}, Run.MsiexecCalls())
@@ -66,7 +66,7 @@ Public Class Runs
     End Sub
 
     <Fact>
-    Public Sub Job5_NothingNewerInstallsNothingAndStartsExe()
+    Public Sub NothingNewerInstallsNothingAndStartsExe()
         Using Run As New Scenario()
             Run.Run({Run.Packages, V11, V8, V11, Run.Exe})
             Assert.Empty(Run.MsiexecCalls())
@@ -76,7 +76,7 @@ Public Class Runs
     End Sub
 
     <Fact>
-    Public Sub Job6_EmptyExeStartsNothingAndLogsError()
+    Public Sub EmptyExeStartsNothingAndLogsError()
         Using Run As New Scenario()
             Run.Run({Run.Packages, V11, V8, V11, ""})
             Assert.False(Run.Started())
@@ -85,7 +85,7 @@ Public Class Runs
     End Sub
 
     <Fact>
-    Public Sub Job7_OtherArgumentCountDoesNothing()
+    Public Sub OtherArgumentCountDoesNothing()
         Using Run As New Scenario()
             Dim Watch As Stopwatch = Stopwatch.StartNew()
             Run.Run({Run.Packages, V7, V8, V11})
@@ -96,7 +96,7 @@ Public Class Runs
     End Sub
 
     <Fact>
-    Public Sub Job8_MissingPackageShowsErrorAndInstallsNothing()
+    Public Sub MissingPackageShowsErrorAndInstallsNothing()
         Using Run As New Scenario()
             File.Delete(Path.Combine(Run.Packages, "PRIRORIOService.msi"))
             Run.Run({Run.Packages, V7, V8, V11, Run.Exe},
@@ -113,7 +113,7 @@ Public Class Runs
     End Sub
 
     <Fact>
-    Public Sub Job10_EntriesOfEachRunStayInTheLog()
+    Public Sub EntriesOfEachRunStayInTheLog()
         Using Run As New Scenario()
             Run.Run({})
             Run.Run({Run.Packages})

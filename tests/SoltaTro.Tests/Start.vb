@@ -2,7 +2,7 @@ Imports Xunit
 
 Public Class Start
     <Fact>
-    Public Sub Job1_WindowShowsStepsAndProgramVersion()
+    Public Sub WindowShowsStepsAndProgramVersion()
         Using Form As New Global.SoltaTro.SoltaTro()
             ' Load disables the close button through user32 before it writes the version label.
             Form.Show()
