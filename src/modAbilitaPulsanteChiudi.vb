@@ -38,7 +38,7 @@ Module modAbilitaPulsanteChiudi
     End Function
 
     Friend Sub DisableCloseButton(ByVal Form As Form, ByVal Cp As CreateParams)
-        Dim hSysMenu As New System.Runtime.InteropServices.HandleRef(Nothing, Form.Handle)
+        Dim hWnd As New System.Runtime.InteropServices.HandleRef(Nothing, Form.Handle)
         Const CS_NOCLOSE As Integer = &H200  'Define the constant values for egnabling and disabling
         Dim wlp As IntPtr
         ' CS_NOCLOSE is a class style, so the close button goes for every window of this window
@@ -47,18 +47,18 @@ Module modAbilitaPulsanteChiudi
         ' The whole class style is overwritten with Cp.ClassStyle, so Cp must already hold every
         ' other style bit that should stay.
         wlp = New IntPtr(Cp.ClassStyle) 'Create the return value
-        SetClassLong(hSysMenu, ClassLongFlags.GCL_STYLE, wlp) 'Call the function to disable the close button
+        SetClassLong(hWnd, ClassLongFlags.GCL_STYLE, wlp) 'Call the function to disable the close button
     End Sub
 
     Friend Sub EnableCloseButton(ByVal Form As Form, ByVal Cp As CreateParams)
-        Dim hSysMenu As New System.Runtime.InteropServices.HandleRef(Nothing, Form.Handle)
+        Dim hWnd As New System.Runtime.InteropServices.HandleRef(Nothing, Form.Handle)
         Const CS_NOCLOSE As Integer = &H200 ' disable close
         Dim wlp As IntPtr
         ' Only the CS_NOCLOSE bit is cleared; the rest of Cp.ClassStyle is written back as the new
         ' class style.
         Cp.ClassStyle = Cp.ClassStyle And Not CS_NOCLOSE 'Set the return value
         wlp = New IntPtr(Cp.ClassStyle) 'Create the return value
-        SetClassLong(hSysMenu, ClassLongFlags.GCL_STYLE, wlp) 'Call the function to enable the close button
+        SetClassLong(hWnd, ClassLongFlags.GCL_STYLE, wlp) 'Call the function to enable the close button
     End Sub
 
 
