@@ -36,10 +36,10 @@ Public Class SoltaTro
     ''' Marks the current step as done or failed, then moves the arrow to the next one. Every branch
     ''' below must call this the same number of times, or the four icons fall out of step.
     ''' </summary>
-    Private Sub SetInconStep(Success As Boolean)
+    Private Sub SetIconStep(Success As Boolean)
         ' The worker calls this from its own thread; the icons are changed on the form's thread.
         If Me.InvokeRequired Then
-            Me.Invoke(New Action(Of Boolean)(AddressOf SetInconStep), Success)
+            Me.Invoke(New Action(Of Boolean)(AddressOf SetIconStep), Success)
             Return
         End If
 
@@ -82,7 +82,7 @@ Public Class SoltaTro
         lblVersione.Text = lblVersione.Text & " " & My.Application.Info.Version.ToString()
 
         ' Moves to step 1 before the worker starts; the worker then marks it done at its first
-        ' SetInconStep.
+        ' SetIconStep.
         StepSuccessivo()
 
         'Avvia il lavoro in parallelo
@@ -140,7 +140,7 @@ Public Class SoltaTro
                 ' --------------------------------------------------------------------------------------------------------------------------------------
                 Me.BeginInvoke(New UiVersioni(AddressOf UiAggiornaVersioni), strVersCorrente, strVersMSI, strVersMSP, mcstAppInstalledProductName)
 
-                SetInconStep(True)
+                SetIconStep(True)
                 'ATTENDE 7 SECONDI X CHIUSURA PROCESSO
                 System.Threading.Thread.Sleep(7000)
 
@@ -150,45 +150,45 @@ Public Class SoltaTro
                     'MSI
                     If EseguiOperazioniNecessariePrimaDiAggiornare(strVersCorrente) AndAlso WI.InstallaAggiornamento(mcstAppInstalledProductName, mcstAppUpdateCode, strPathMSI) Then
 
-                        SetInconStep(True)
+                        SetIconStep(True)
 
                         ' msi ha successo --> msp ?
                         If VersioneConfrontabile(strVersMSP) > VersioneConfrontabile(strVersMSI) Then
                             ' The MSP file 1.0.11 is newer than the MSI 1.0.8 currently installed, install it
                             If WI.InstallaPatch(mcstAppInstalledProductName, mcstAppUpdateCode, strPathMSP) Then
-                                SetInconStep(True)
+                                SetIconStep(True)
                             Else
-                                SetInconStep(False)
+                                SetIconStep(False)
                             End If
                         Else
                             ' The MSP is not newer than the MSI just installed, so the patch step
                             ' is marked as not run.
-                            SetInconStep(False)
+                            SetIconStep(False)
                         End If
 
                     Else
                         ' Two calls: both the MSI step and the MSP step are marked failed, so the
                         ' last step stays fourth.
-                        SetInconStep(False)
-                        SetInconStep(False)
+                        SetIconStep(False)
+                        SetIconStep(False)
                     End If
 
                 ElseIf VersioneConfrontabile(strVersMSP) > VersioneConfrontabile(strVersCorrente) Then
                     ' The MSP file 1.0.11 is newer than the MSI 1.0.7 currently installed, install it
-                    SetInconStep(False)
+                    SetIconStep(False)
                     If WI.InstallaPatch(mcstAppInstalledProductName, mcstAppUpdateCode, strPathMSP) Then
-                        SetInconStep(True)
+                        SetIconStep(True)
                     Else
-                        SetInconStep(False)
+                        SetIconStep(False)
                     End If
 
 
                 Else
                     ' Version file identical or newer than those of the application installed
                     ' No upgrade is necessary
-                    SetInconStep(False)
+                    SetIconStep(False)
                     ' Neither package is newer, so both steps are marked as not run.
-                    SetInconStep(False)
+                    SetIconStep(False)
 
 
                 End If
@@ -223,10 +223,10 @@ Public Class SoltaTro
                         Thread.Sleep(15000)
                     Next
 
-                    SetInconStep(pr IsNot Nothing)
+                    SetIconStep(pr IsNot Nothing)
 
                 Else
-                    SetInconStep(False)
+                    SetIconStep(False)
                     mEventLog.WriteEntry($"ExeApp mancante ='{strExeApp}'", EventLogEntryType.Error)
                 End If
 
