@@ -111,23 +111,30 @@ Public Module WI
         Return ExitCode = 0 OrElse ExitCode = 1641 OrElse ExitCode = 3010
     End Function
 
+    ' With a known install source, the package is copied there, overwriting any file of the same
+    ' name, and installed from that folder; else it is installed from where it is.
+    Private Function CopiaNellaSorgente(ByVal InstalledProductName As String, _
+                                        ByVal UpdateCode As String, _
+                                        ByVal PackagePath As String) As String
+        Dim Source As String = GetMWIInstalledProductInstallSource(InstalledProductName, UpdateCode)
+        If Source.Length > 0 Then
+            Source &= "\" & System.IO.Path.GetFileName(PackagePath)
+            If StrComp(Source, PackagePath, CompareMethod.Text) <> 0 Then
+                System.IO.File.Copy(PackagePath, Source, True)
+            Else
+                Source = PackagePath
+            End If
+        Else
+            Source = PackagePath
+        End If
+        Return Source
+    End Function
+
     Public Function InstallaAggiornamento(ByVal InstalledProductName As String, _
                                           ByVal UpdateCode As String, _
                                           ByVal PackagePath As String) As Boolean
         Try
-            Dim Source As String = GetMWIInstalledProductInstallSource(InstalledProductName, UpdateCode)
-            ' With a known install source, the package is copied there, overwriting any file of
-            ' the same name, and installed from that folder.
-            If Source.Length > 0 Then
-                Source &= "\" & System.IO.Path.GetFileName(PackagePath)
-                If StrComp(Source, PackagePath, CompareMethod.Text) <> 0 Then
-                    System.IO.File.Copy(PackagePath, Source, True)
-                Else
-                    Source = PackagePath
-                End If
-            Else
-                Source = PackagePath
-            End If
+            Dim Source As String = CopiaNellaSorgente(InstalledProductName, UpdateCode, PackagePath)
 
             ' /qb shows basic progress UI and /promptrestart asks before rebooting; the path is
             ' quoted for spaces. WaitForExit blocks until msiexec ends.
@@ -146,18 +153,7 @@ Public Module WI
                                   ByVal UpdateCode As String, _
                                   ByVal PatchPath As String) As Boolean
         Try
-            ' As for the MSI, with a known install source the patch is copied there, overwriting a
-            ' same-named file, then applied with /p.
-            Dim Source As String = GetMWIInstalledProductInstallSource(InstalledProductName, UpdateCode)
-            If Source.Length > 0 Then
-                Source &= "\" & System.IO.Path.GetFileName(PatchPath)
-                If StrComp(Source, PatchPath, CompareMethod.Text) <> 0 Then
-                    System.IO.File.Copy(PatchPath, Source, True)
-                End If
-            Else
-                Source = PatchPath
-            End If
-
+            Dim Source As String = CopiaNellaSorgente(InstalledProductName, UpdateCode, PatchPath)
             Dim p As Process = Process.Start("msiexec.exe", "/qb /promptrestart /p """ & Source & """")
             p.WaitForExit()
             Return MsiexecRiuscito(p.ExitCode)
